@@ -1,10 +1,15 @@
+' Both test classes open the X display; opened at the same moment from two processes, it was refused now and then.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class StartTests
 
     <Fact>
     Public Sub ProgramStartsAndStaysUpWithForm1()
-        Dim Program As Process = Process.Start("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "USB1770DnetSample.exe") & """")
+        Dim Start As New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "USB1770DnetSample.exe") & """") With {
+            .UseShellExecute = False, .RedirectStandardError = True}
+        Dim Program As Process = Process.Start(Start)
         Try
-            Assert.False(Program.WaitForExit(5000), "the program ended at start")
+            If Program.WaitForExit(5000) Then Assert.True(False, "the program ended at start: " & Program.StandardError.ReadToEnd())
         Finally
             If Not Program.HasExited Then Program.Kill()
         End Try

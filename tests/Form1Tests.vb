@@ -1,0 +1,59 @@
+Public Class Form1Tests
+    Implements IDisposable
+
+    ' Read by the driver stand-in's LoadDriver, which Configure and Open Interface call.
+    Const SerialOfNode2 As String = "305419896"
+
+    Private ReadOnly Window As New Form1
+
+    Public Sub New()
+        Environment.SetEnvironmentVariable("INC_DNET_ACCESS_POINT", "456")
+        Environment.SetEnvironmentVariable("INC_DNET_NODES", "2=" & SerialOfNode2 & " 5=11259375")
+        Window.Show()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Window.Dispose()
+    End Sub
+
+    Private Sub Click(ParamArray ButtonNames As String())
+        For Each Name As String In ButtonNames
+            CType(Window.Controls(Name), Button).PerformClick()
+        Next
+    End Sub
+
+    Private ReadOnly Property SerialBox As TextBox
+        Get
+            Return CType(Window.Controls("TextBoxSerial"), TextBox)
+        End Get
+    End Property
+
+    <Fact>
+    Public Sub ReadSerialShowsNode2SerialNumber()
+        Click("ButtonConfigure", "ButtonOpenInterface", "ButtonStartScan", "Button2")
+        Assert.Equal(SerialOfNode2, SerialBox.Text)
+    End Sub
+
+    <Theory>
+    <InlineData("ButtonStopScan")>
+    <InlineData("ButtonCloseInterface")>
+    Public Sub ReadSerialHasNoEffectAfter(ButtonName As String)
+        Click("ButtonConfigure", "ButtonOpenInterface", "ButtonStartScan", "Button2")
+        SerialBox.Text = ""
+        Click(ButtonName, "Button2")
+        Assert.Equal("", SerialBox.Text)
+    End Sub
+
+    <Fact>
+    Public Sub OpenInterfaceWithoutConfigureFails()
+        Click("ButtonOpenInterface", "ButtonStartScan", "Button2")
+        Assert.Equal("", SerialBox.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ReadSerialBeforeStartScanLeavesBoxEmpty()
+        Click("ButtonConfigure", "ButtonOpenInterface", "Button2")
+        Assert.Equal("", SerialBox.Text)
+    End Sub
+
+End Class
