@@ -1,4 +1,4 @@
-' Both test classes open the X display; opened at the same moment from two processes, it was refused now and then.
+' One test at a time, so that the test host and the program that the start test runs don't open the X display at once.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Class StartTests
