@@ -1,12 +1,12 @@
 Public Class Form1Tests
     Implements IDisposable
 
-    ' Read by the driver stand-in's LoadDriver, which Configure and Open Interface call.
     Const SerialOfNode2 As String = "305419896"
 
     Private ReadOnly Window As New Form1
 
     Public Sub New()
+        ' Read by the driver stand-in's LoadDriver, which Configure and Open Interface call.
         Environment.SetEnvironmentVariable("INC_DNET_ACCESS_POINT", "456")
         Environment.SetEnvironmentVariable("INC_DNET_NODES", "2=" & SerialOfNode2 & " 5=11259375")
         Window.Show()
