@@ -5,6 +5,7 @@
  *   INC_DNET_NODES         the nodes on the bus as MACID=SERIAL pairs, e.g. "2=305419896 5=11259375"
  * Only the functions that Form1 calls are here. Each call writes one line to standard error. */
 #include <errno.h>
+#include <stdarg.h>
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
@@ -26,11 +27,17 @@ static unsigned long serial_number[NODES];
 static int handle, last_handle, baud, mac_id, online, scanning;
 static int scan_list[NODES];              /* connection type, 0 when not in the scan list */
 
-/* Writes the trace line; keeps errno, which Form1 reads as Err.LastDllError after the call. */
-static int result(int ok, const char *call)
+/* Writes the trace line, the call as format and arguments give it, then its result; keeps errno,
+ * which Form1 reads as Err.LastDllError after the call. */
+__attribute__((format(printf, 2, 3))) static int result(int ok, const char *format, ...)
 {
     int error = errno;
-    fprintf(stderr, "INC_DNET %s -> %s\n", call, ok ? "true" : "false");
+    va_list arguments;
+    va_start(arguments, format);
+    fputs("INC_DNET ", stderr);
+    vfprintf(stderr, format, arguments);
+    fprintf(stderr, " -> %s\n", ok ? "true" : "false");
+    va_end(arguments);
     errno = error;
     return ok;
 }
@@ -40,7 +47,6 @@ static int is_open(int h) { return h != 0 && h == handle; }
 int LoadDriver(void)
 {
     const char *text = getenv("INC_DNET_ACCESS_POINT"), *list = getenv("INC_DNET_NODES"), *nodes = list;
-    char call[600];
     int mac, used;
     unsigned long serial;
 
@@ -53,22 +59,18 @@ int LoadDriver(void)
         }
         nodes += used;
     }
-    snprintf(call, sizeof call, "LoadDriver(access point \"%s\", nodes \"%.300s\")", access_point, list ? list : "");
-    return result(1, call);
+    return result(1, "LoadDriver(access point \"%s\", nodes \"%s\")", access_point, list ? list : "");
 }
 
 int HardwareConfigurationWindow(INTERFACE_CONFIGURATION *config)
 {
-    char call[100];
-    snprintf(call, sizeof call, "HardwareConfigurationWindow(type %d)", config->Network_Interface_Type);
-    return result(config->Network_Interface_Type == NETWORK_INTERFACE_INC_USB1770, call);
+    int type = config->Network_Interface_Type;
+    return result(type == NETWORK_INTERFACE_INC_USB1770, "HardwareConfigurationWindow(type %d)", type);
 }
 
 int OpenInterface(int *dnet_handle, INTERFACE_CONFIGURATION *config)
 {
-    char call[400];
-    int ok = 0, length = snprintf(call, sizeof call, "OpenInterface(type %d, access point \"%.255s\")",
-                                  config->Network_Interface_Type, config->AccessPoint);
+    int ok = 0;
     if (config->Network_Interface_Type != NETWORK_INTERFACE_INC_USB1770)
         errno = EINVAL;
     else if (access_point[0] == 0 || strncmp(config->AccessPoint, access_point, sizeof config->AccessPoint) != 0)
@@ -79,98 +81,80 @@ int OpenInterface(int *dnet_handle, INTERFACE_CONFIGURATION *config)
         memset(scan_list, 0, sizeof scan_list);
         ok = 1;
     }
-    if (ok)
-        snprintf(call + length, sizeof call - length, " handle %d", handle);
-    else
-        snprintf(call + length, sizeof call - length, " errno %d", errno);
-    return result(ok, call);
+    return result(ok, "OpenInterface(type %d, access point \"%.255s\") %s %d", config->Network_Interface_Type,
+                  config->AccessPoint, ok ? "handle" : "errno", ok ? handle : errno);
 }
 
 int SetBaud(int dnet_handle, int new_baud)
 {
-    char call[100];
     int ok = is_open(dnet_handle) && (new_baud == 125000 || new_baud == 250000 || new_baud == 500000);
     if (ok)
         baud = new_baud;
-    snprintf(call, sizeof call, "SetBaud(handle %d, %d)", dnet_handle, new_baud);
-    return result(ok, call);
+    return result(ok, "SetBaud(handle %d, %d)", dnet_handle, new_baud);
 }
 
 int SetMacID(int dnet_handle, unsigned char new_mac_id)
 {
-    char call[100];
     int ok = is_open(dnet_handle) && new_mac_id < NODES;
     if (ok)
         mac_id = new_mac_id;
-    snprintf(call, sizeof call, "SetMacID(handle %d, %d)", dnet_handle, new_mac_id);
-    return result(ok, call);
+    return result(ok, "SetMacID(handle %d, %d)", dnet_handle, new_mac_id);
 }
 
 int SetOnline(int dnet_handle, int state)
 {
-    char call[100];
     int ok = is_open(dnet_handle);
     if (ok)
         online = state != 0;
-    snprintf(call, sizeof call, "SetOnline(handle %d, %s)", dnet_handle, state ? "true" : "false");
-    return result(ok, call);
+    return result(ok, "SetOnline(handle %d, %s)", dnet_handle, state ? "true" : "false");
 }
 
 /* conn_info is the 28-byte NODE_CONNECTION_INFO; the stand-in does not read it. */
 int AddToScanlist(int dnet_handle, unsigned char node, unsigned char conn_type, const void *conn_info)
 {
-    char call[100];
     int ok = is_open(dnet_handle) && node < NODES;
     (void)conn_info;
     if (ok)
         scan_list[node] = conn_type;
-    snprintf(call, sizeof call, "AddToScanlist(handle %d, node %d, connection type %d)", dnet_handle, node, conn_type);
-    return result(ok, call);
+    return result(ok, "AddToScanlist(handle %d, node %d, connection type %d)", dnet_handle, node, conn_type);
 }
 
 int StartScan(int dnet_handle)
 {
-    char call[100];
     int ok = is_open(dnet_handle) && online;
     if (ok)
         scanning = 1;
-    snprintf(call, sizeof call, "StartScan(handle %d)", dnet_handle);
-    return result(ok, call);
+    return result(ok, "StartScan(handle %d)", dnet_handle);
 }
 
 int StopScan(int dnet_handle)
 {
-    char call[100];
     int ok = is_open(dnet_handle);
     if (ok)
         scanning = 0;
-    snprintf(call, sizeof call, "StopScan(handle %d)", dnet_handle);
-    return result(ok, call);
+    return result(ok, "StopScan(handle %d)", dnet_handle);
 }
 
 int GetAttribute(int dnet_handle, unsigned char node, short class_id, short instance, short attribute,
                  short *get_size, unsigned char *data)
 {
-    char call[200];
     int ok = is_open(dnet_handle) && scanning && node < NODES && scan_list[node] == 1 && on_bus[node]
              && class_id == 1 && instance == 1 && attribute == 6;
-    int length = snprintf(call, sizeof call, "GetAttribute(handle %d, node %d, class %d, instance %d, attribute %d)",
-                          dnet_handle, node, class_id, instance, attribute);
+    char serial[40] = "";
     if (ok) {
         for (int i = 0; i < 4; i++)
             data[i] = (unsigned char)(serial_number[node] >> (8 * i));
         *get_size = 4;
-        snprintf(call + length, sizeof call - length, " size 4, serial number %lu", serial_number[node]);
+        snprintf(serial, sizeof serial, " size 4, serial number %lu", serial_number[node]);
     }
-    return result(ok, call);
+    return result(ok, "GetAttribute(handle %d, node %d, class %d, instance %d, attribute %d)%s",
+                  dnet_handle, node, class_id, instance, attribute, serial);
 }
 
 int CloseInterface(int dnet_handle)
 {
-    char call[100];
     int ok = is_open(dnet_handle);
     if (ok)
         handle = online = scanning = 0;
-    snprintf(call, sizeof call, "CloseInterface(handle %d)", dnet_handle);
-    return result(ok, call);
+    return result(ok, "CloseInterface(handle %d)", dnet_handle);
 }
