@@ -164,7 +164,7 @@ Public Class Form1
         ' 33 bytes are allocated, but only the first four are read below.
         Dim GetData(32) As Byte
         Dim GetSize As Short
-        Dim SerialNumber As Integer
+        Dim SerialNumber As Long
 
         ' GetData(0) passes the address of the first element, so the DLL fills the array from
         ' there.
@@ -178,7 +178,7 @@ Public Class Form1
         If Success Then
             ' Bytes come least significant first, so 78 56 34 12 (hex) gives &H12345678 =
             ' 305419896.
-            SerialNumber = CInt(GetData(3)) * CInt(16777216) 'multiply by 2^24
+            SerialNumber = CLng(GetData(3)) * CLng(16777216) 'multiply by 2^24
             SerialNumber = SerialNumber + CInt(GetData(2)) * CInt(65536)     'multiply by 2^16
             SerialNumber = SerialNumber + CInt(GetData(1)) * CInt(256)       'multiply by 2^8
             SerialNumber = SerialNumber + CInt(GetData(0)) * CInt(1)         'multiply by 2^0

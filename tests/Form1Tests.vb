@@ -28,10 +28,14 @@ Public Class Form1Tests
         End Get
     End Property
 
-    <Fact>
-    Public Sub ReadSerialShowsNode2SerialNumber()
+    ' The second serial's most significant byte is 128 or higher.
+    <Theory>
+    <InlineData(SerialOfNode2)>
+    <InlineData("4023233417")>
+    Public Sub ReadSerialShowsNode2SerialNumber(Serial As String)
+        Environment.SetEnvironmentVariable("INC_DNET_NODES", "2=" & Serial & " 5=11259375")
         Click("ButtonConfigure", "ButtonOpenInterface", "ButtonStartScan", "Button2")
-        Assert.Equal(SerialOfNode2, SerialBox.Text)
+        Assert.Equal(Serial, SerialBox.Text)
     End Sub
 
     <Theory>
