@@ -106,10 +106,10 @@ Public Class Form1
             Success = SetBaud(InterfaceHandle, 125000) '125k baud
 
             'Set Mac ID
-            Success = SetMacID(InterfaceHandle, 1)
+            If Success Then Success = SetMacID(InterfaceHandle, 1)
 
             ' Baud and MacID are set before the adapter goes online.
-            Success = SetOnline(InterfaceHandle, True) 'online
+            If Success Then Success = SetOnline(InterfaceHandle, True) 'online
         Else
             ' A Declare call keeps the Win32 last error, so read it here before any other API call
             ' replaces it.
