@@ -23,7 +23,7 @@ Partial Class Form1
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.ButtonOpenInterface = New System.Windows.Forms.Button()
-        Me.Button2 = New System.Windows.Forms.Button()
+        Me.ButtonReadSerial = New System.Windows.Forms.Button()
         Me.ButtonCloseInterface = New System.Windows.Forms.Button()
         Me.TextBoxSerial = New System.Windows.Forms.TextBox()
         Me.ButtonConfigure = New System.Windows.Forms.Button()
@@ -40,14 +40,14 @@ Partial Class Form1
         Me.ButtonOpenInterface.Text = "Open Interface"
         Me.ButtonOpenInterface.UseVisualStyleBackColor = True
         '
-        'Button2
+        'ButtonReadSerial
         '
-        Me.Button2.Location = New System.Drawing.Point(167, 210)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(98, 23)
-        Me.Button2.TabIndex = 1
-        Me.Button2.Text = "Read Serial"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.ButtonReadSerial.Location = New System.Drawing.Point(167, 210)
+        Me.ButtonReadSerial.Name = "ButtonReadSerial"
+        Me.ButtonReadSerial.Size = New System.Drawing.Size(98, 23)
+        Me.ButtonReadSerial.TabIndex = 1
+        Me.ButtonReadSerial.Text = "Read Serial"
+        Me.ButtonReadSerial.UseVisualStyleBackColor = True
         '
         'ButtonCloseInterface
         '
@@ -103,7 +103,7 @@ Partial Class Form1
         Me.Controls.Add(Me.ButtonConfigure)
         Me.Controls.Add(Me.TextBoxSerial)
         Me.Controls.Add(Me.ButtonCloseInterface)
-        Me.Controls.Add(Me.Button2)
+        Me.Controls.Add(Me.ButtonReadSerial)
         Me.Controls.Add(Me.ButtonOpenInterface)
         Me.Name = "Form1"
         Me.Text = "INC DNET Sample"
@@ -112,7 +112,7 @@ Partial Class Form1
 
     End Sub
     Friend WithEvents ButtonOpenInterface As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents ButtonReadSerial As System.Windows.Forms.Button
     Friend WithEvents ButtonCloseInterface As System.Windows.Forms.Button
     Friend WithEvents TextBoxSerial As System.Windows.Forms.TextBox
     Friend WithEvents ButtonConfigure As System.Windows.Forms.Button

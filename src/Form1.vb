@@ -159,7 +159,7 @@ Public Class Form1
         StopScan(InterfaceHandle)
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub ButtonReadSerial_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonReadSerial.Click
         Dim Success As Boolean
         ' 33 bytes are allocated, but only the first four are read below.
         Dim GetData(32) As Byte

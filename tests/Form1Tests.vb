@@ -34,7 +34,7 @@ Public Class Form1Tests
     <InlineData("4023233417")>
     Public Sub ReadSerialShowsNode2SerialNumber(Serial As String)
         Environment.SetEnvironmentVariable("INC_DNET_NODES", "2=" & Serial & " 5=11259375")
-        Click("ButtonConfigure", "ButtonOpenInterface", "ButtonStartScan", "Button2")
+        Click("ButtonConfigure", "ButtonOpenInterface", "ButtonStartScan", "ButtonReadSerial")
         Assert.Equal(Serial, SerialBox.Text)
     End Sub
 
@@ -42,21 +42,21 @@ Public Class Form1Tests
     <InlineData("ButtonStopScan")>
     <InlineData("ButtonCloseInterface")>
     Public Sub ReadSerialHasNoEffectAfter(ButtonName As String)
-        Click("ButtonConfigure", "ButtonOpenInterface", "ButtonStartScan", "Button2")
+        Click("ButtonConfigure", "ButtonOpenInterface", "ButtonStartScan", "ButtonReadSerial")
         SerialBox.Text = ""
-        Click(ButtonName, "Button2")
+        Click(ButtonName, "ButtonReadSerial")
         Assert.Equal("", SerialBox.Text)
     End Sub
 
     <Fact>
     Public Sub OpenInterfaceWithoutConfigureFails()
-        Click("ButtonOpenInterface", "ButtonStartScan", "Button2")
+        Click("ButtonOpenInterface", "ButtonStartScan", "ButtonReadSerial")
         Assert.Equal("", SerialBox.Text)
     End Sub
 
     <Fact>
     Public Sub ReadSerialBeforeStartScanLeavesBoxEmpty()
-        Click("ButtonConfigure", "ButtonOpenInterface", "Button2")
+        Click("ButtonConfigure", "ButtonOpenInterface", "ButtonReadSerial")
         Assert.Equal("", SerialBox.Text)
     End Sub
 
