@@ -149,7 +149,7 @@ Public Class Form1
         NodeInfo.Explicit_EPR = 2500           '2500ms expected packet rate
 
         'Add Node to Scanlist (blind scan)
-        Success = AddToScanlist(InterfaceHandle, CByte(2), 1, NodeInfo)
+        Success = AddToScanlist(InterfaceHandle, 2, 1, NodeInfo)
 
         'Start Scan
         Success = StartScan(InterfaceHandle)
@@ -178,10 +178,10 @@ Public Class Form1
         If Success Then
             ' Bytes come least significant first, so 78 56 34 12 (hex) gives &H12345678 =
             ' 305419896.
-            SerialNumber = CLng(GetData(3)) * CLng(16777216) 'multiply by 2^24
-            SerialNumber = SerialNumber + CInt(GetData(2)) * CInt(65536)     'multiply by 2^16
-            SerialNumber = SerialNumber + CInt(GetData(1)) * CInt(256)       'multiply by 2^8
-            SerialNumber = SerialNumber + CInt(GetData(0)) * CInt(1)         'multiply by 2^0
+            SerialNumber = CLng(GetData(3)) * 16777216 'multiply by 2^24
+            SerialNumber = SerialNumber + GetData(2) * 65536     'multiply by 2^16
+            SerialNumber = SerialNumber + GetData(1) * 256       'multiply by 2^8
+            SerialNumber = SerialNumber + GetData(0) * 1         'multiply by 2^0
 
             TextBoxSerial.Text = CStr(SerialNumber)
         End If
