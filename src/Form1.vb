@@ -2,7 +2,6 @@ Option Strict On
 
 Public Class Form1
 
-    ' Avoiding magic numbers
     Const NETWORK_INTERFACE_INC_USB1770 As Integer = 1
 
     ''' <summary>
